@@ -1,0 +1,20 @@
+Imports System.Security.Cryptography
+Public Class LicenseValidator
+    Public Shared Function Validate(productSKU As String, serialKey As String, rfc As String, series As String, folioFrom As Long, folioTo As Long) As Boolean
+        Dim validated As Boolean = False
+        Dim tmpHex As String
+        Dim licBin As String
+        Dim comName As String
+        Dim folioInfo As String
+        Dim internalRFC As String
+
+        internalRFC = StringHelper.RemoveSpaces(StringHelper.RemoveDashes(rfc))
+
+        comName = String.Format("{0}|{1}", productSKU, Trim(internalRFC))
+        folioInfo = String.Format("{0}|{1}|{2}", series, folioFrom, folioTo).Replace(" ", String.Empty)
+        licBin = StringHelper.Base32Dec(StringHelper.RemoveDashes(serialKey))
+        tmpHex = StringHelper.BinStrToHexStr(licBin)
+        validated = KeyHelper.ValidateKeyCode(tmpHex, comName, folioInfo)
+        Return validated
+    End Function
+End Class
