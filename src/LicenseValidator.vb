@@ -1,7 +1,5 @@
-Imports System.Security.Cryptography
 Public Class LicenseValidator
     Public Shared Function Validate(productSKU As String, serialKey As String, rfc As String, series As String, folioFrom As Long, folioTo As Long) As Boolean
-        Dim validated As Boolean = False
         Dim tmpHex As String
         Dim licBin As String
         Dim comName As String
@@ -14,7 +12,6 @@ Public Class LicenseValidator
         folioInfo = String.Format("{0}|{1}|{2}", series, folioFrom, folioTo).Replace(" ", String.Empty)
         licBin = StringHelper.Base32Dec(StringHelper.RemoveDashes(serialKey))
         tmpHex = StringHelper.BinStrToHexStr(licBin)
-        validated = KeyHelper.ValidateKeyCode(tmpHex, comName, folioInfo)
-        Return validated
+        Return KeyHelper.ValidateKeyCode(tmpHex, comName, folioInfo)
     End Function
 End Class
