@@ -51,14 +51,14 @@ Module KeyHelper
             HalfBin2 = StringHelper.HexStrToBinStr(TmpName)
 
             KeyB1 = Asc(Mid(HalfBin, 1, 1))
-            KeyW1 = CInt(Asc(Mid(HalfBin, 2, 1)))
-            KeyB2 = CByte(Asc(Mid(HalfBin2, 1, 1)))
-            KeyB3 = CByte(Asc(Mid(HalfBin2, 2, 1)))
+            KeyW1 = Asc(Mid(HalfBin, 2, 1))
+            KeyB2 = Asc(Mid(HalfBin2, 1, 1))
+            KeyB3 = Asc(Mid(HalfBin2, 2, 1))
 
             RightBit = KeyB1 Xor KeyB2
             LeftBit = KeyW1 Xor KeyB3
 
-            KeyFBits = (CInt(RightBit) * 256) Or LeftBit
+            KeyFBits = (RightBit * 256) Or LeftBit
         Else
             KeyFBits = 0
         End If
