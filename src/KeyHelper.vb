@@ -37,7 +37,7 @@ Module KeyHelper
         Dim KeyB1, KeyB2, KeyB3 As Byte
         Dim KeyW1 As Integer
         Dim VerifyBin As String
-        Dim TmpName, HHash As String
+        Dim HashTail, HHash As String
         Dim KeyFBits As Integer
         Dim LeftBit, RightBit As Integer
 
@@ -46,9 +46,9 @@ Module KeyHelper
             HHash = LCase(UserName) & LCase(ProjName)
             HHash = MD5Helper.DigestStrToHexStr(HHash)
             VerifyBin = Right(KeyCode, 4)
-            TmpName = Right(HHash, 4)
+            HashTail = Right(HHash, 4)
             HalfBin = StringHelper.HexStrToBinStr(VerifyBin)
-            HalfBin2 = StringHelper.HexStrToBinStr(TmpName)
+            HalfBin2 = StringHelper.HexStrToBinStr(HashTail)
 
             KeyB1 = Asc(Mid(HalfBin, 1, 1))
             KeyW1 = Asc(Mid(HalfBin, 2, 1))
